@@ -1,0 +1,3 @@
+Public Class lizenz_info
+
+End Class
