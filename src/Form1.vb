@@ -161,7 +161,7 @@ Public Class Form1
     End Sub
     Private Sub Button_firewalleintraege_loeschen_Click(sender As Object, e As EventArgs) Handles Button_firewalleintraege_loeschen.Click
         Cursor = Cursors.WaitCursor
-        Dim firewallPolicy As NetFwTypeLib.INetFwPolicy2 = CType(Activator.CreateInstance(Type.GetTypeFromProgID("HNetCfg.FwPolicy2")), NetFwTypeLib.INetFwPolicy2)
+        Dim firewallPolicy As NetFwTypeLib.INetFwPolicy2 = CType(CreateObject("HNetCfg.FwPolicy2"), NetFwTypeLib.INetFwPolicy2)
         Dim firewallRules As NetFwTypeLib.INetFwRules = firewallPolicy.Rules
         If Not (firewallRules Is Nothing) Then
             For Each rule As NetFwTypeLib.INetFwRule In firewallRules
