@@ -1,3 +1,4 @@
+<Collection("Program")>
 Public Class FirewallTests
     Implements IDisposable
 
