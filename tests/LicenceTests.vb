@@ -2,14 +2,12 @@ Imports Microsoft.Win32
 
 <Collection("Program")>
 Public Class LicenceTests
-    Implements IDisposable
-
-    Private ReadOnly run As New Session()
+    Inherits Session
 
     <Fact>
     Public Sub Dialog_RefusesExampleAndWrongKey_AndStaysOpen()
-        run.Service("wIP2Ban") = "Running"
-        Dim form = run.Show()
+        Service("wIP2Ban") = "Running"
+        Dim form = Show()
         form.LizenzToolStripMenuItem.PerformClick()
         Dim dialog = Global.wIP2Ban.My.MyProject.Forms.Lizenz_eingeben
         Assert.True(Session.Wait(Function() dialog.Visible))
@@ -17,7 +15,7 @@ Public Class LicenceTests
             dialog.TextBox1.Text = key
             dialog.Button1.PerformClick()
         Next
-        Assert.Equal({"Dies ist nur ein Beispiel für die korrekte Syntax", "Diese Lizenz scheint nicht zu stimmen."}, run.Messages)
+        Assert.Equal({"Dies ist nur ein Beispiel für die korrekte Syntax", "Diese Lizenz scheint nicht zu stimmen."}, Messages)
         Assert.False(File.Exists("wip2ban_d\liz") OrElse File.Exists(Session.Data("liz")))
         Assert.True(dialog.Visible)
     End Sub
@@ -45,9 +43,5 @@ Public Class LicenceTests
             Assert.Equal("keine", form.GetStringFromRegistry(key, "Fehlt", "keine"))
         End Using
         Registry.CurrentUser.DeleteSubKeyTree("Software\wIP2Ban.Tests")
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        run.Dispose()
     End Sub
 End Class

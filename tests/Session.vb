@@ -1,6 +1,6 @@
 Imports System.Reflection
 
-' One test's run of the program: a stand-ins' state folder of its own, wip2ban_d beside the program,
+' The base of every test class, one test's run of the program: a stand-ins' state folder of its own, wip2ban_d beside the program,
 ' Form1's default instance shown as the program shows it, and every dialog answered and its text kept.
 Public Class Session
     Implements IDisposable
