@@ -145,7 +145,7 @@ Public Class Form1
             If (debugFileInfo.Length / 1024 / 1024) > 5 Then
                 Try
                     Directory.CreateDirectory(customPath & "Log")
-                    System.IO.File.WriteAllText(customPath & "Log\" & Now.ToShortDateString & "_" & Now.Hour & "-" & Now.Minute & "-" & Now.Second & "_IP2BanLog.txt", TextBox_log.Text)
+                    System.IO.File.WriteAllText(customPath & "Log\" & Now.ToShortDateString.Replace("/", "-") & "_" & Now.Hour & "-" & Now.Minute & "-" & Now.Second & "_IP2BanLog.txt", TextBox_log.Text)
                     System.IO.File.Delete(filePath)
                     TextBox_log.Text = ""
                 Catch ex As Exception
@@ -234,9 +234,12 @@ Public Class Form1
             }
             process.Start()
             process.WaitForExit()
-            Console.WriteLine(process.StandardOutput.ReadToEnd())
+            Dim output As String = process.StandardOutput.ReadToEnd()
+            Console.WriteLine(output)
+            If process.ExitCode <> 0 Then Throw New Exception(output)
         Catch ex As Exception
             Console.WriteLine("Fehler beim Löschen der Firewall-Regel: " & ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -252,11 +255,11 @@ Public Class Form1
         Dim serviceExists As Boolean = ServiceController.GetServices().Any(Function(s) s.ServiceName = serviceName)
         If serviceExists Then
 
-            ' Status is read once. The fixed one-second pauses are the only wait between Stop and
-            ' Start and before the message.
+            ' Status is read once. Start waits until a running service has stopped; a fixed
+            ' one-second pause comes before the message.
             If sc.Status = ServiceControllerStatus.Running Then
                 sc.Stop()
-                Threading.Thread.Sleep(1000)
+                sc.WaitForStatus(ServiceControllerStatus.Stopped)
             End If
             sc.Start()
             Threading.Thread.Sleep(1000)

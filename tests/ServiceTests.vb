@@ -23,11 +23,15 @@ Public Class ServiceTests
     End Sub
 
     <Fact>
-    Public Sub Restart_StartsStoppedService()
+    Public Sub Restart_StartsStoppedService_AndWaitsForSlowStop()
         Service("wIP2Ban") = "Stopped"
-        Show().Button2.PerformClick()
+        Dim form = Show()
+        form.Button2.PerformClick()
         Assert.Equal("Running", Service("wIP2Ban"))
-        Assert.Contains("Der Dienst wurde gestartet.", Messages)
+        Environment.SetEnvironmentVariable("WIP2BAN_STUB_STOP_MS", "1500")
+        form.Button2.PerformClick()
+        Assert.Equal("Running", Service("wIP2Ban"))
+        Assert.Equal({"Der Dienst wurde gestartet.", "Der Dienst wurde gestartet."}, Messages)
     End Sub
 
     <Fact>

@@ -12,6 +12,7 @@ Public Class Session
 
     Public Sub New()
         Environment.SetEnvironmentVariable("WIP2BAN_STUB_STATE", State)
+        Environment.SetEnvironmentVariable("WIP2BAN_STUB_STOP_MS", Nothing)
         Directory.CreateDirectory(Path.Combine(State, "services"))
         Directory.CreateDirectory(Path.Combine(State, "firewall"))
         For Each name In {"Debug.txt", "liz"}

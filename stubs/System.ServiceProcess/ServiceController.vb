@@ -1,10 +1,11 @@
 ' Stand-in for the Windows service manager (System.ServiceProcess), loaded in place of Mono's through MONO_PATH:
-' only what wIP2Ban calls. Each service is a file services/<name> holding Running or Stopped in the state folder,
-' named by WIP2BAN_STUB_STATE, else wip2ban-stubs in the temporary folder.
+' only what wIP2Ban calls. Each service is a file services/<name> holding Running, StopPending or Stopped in the
+' state folder, named by WIP2BAN_STUB_STATE, else wip2ban-stubs in the temporary folder.
 Imports System.IO
 
 Public Enum ServiceControllerStatus
     Stopped = 1
+    StopPending = 3
     Running = 4
 End Enum
 
@@ -39,11 +40,30 @@ Public Class ServiceController
         End Get
     End Property
 
+    ' As on Windows, a service that still runs or is stopping cannot be started.
     Public Sub Start()
+        If Status <> ServiceControllerStatus.Stopped Then Throw New InvalidOperationException("Cannot start service " & ServiceName & " on computer '.'.")
         File.WriteAllText(StateFile(), "Running")
     End Sub
 
+    ' The service is StopPending until it has stopped, after the milliseconds in WIP2BAN_STUB_STOP_MS (none if unset).
     Public Sub [Stop]()
-        File.WriteAllText(StateFile(), "Stopped")
+        Dim file As String = StateFile()
+        IO.File.WriteAllText(file, "StopPending")
+        Dim delay As Integer = Val(Environment.GetEnvironmentVariable("WIP2BAN_STUB_STOP_MS"))
+        Call New Threading.Thread(
+            Sub()
+                Threading.Thread.Sleep(delay)
+                Try
+                    IO.File.WriteAllText(file, "Stopped")
+                Catch ex As IOException ' the state folder is gone
+                End Try
+            End Sub) With {.IsBackground = True}.Start()
+    End Sub
+
+    Public Sub WaitForStatus(desiredStatus As ServiceControllerStatus)
+        Do Until Status = desiredStatus
+            Threading.Thread.Sleep(250)
+        Loop
     End Sub
 End Class
