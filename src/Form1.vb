@@ -92,7 +92,6 @@ Public Class Form1
 
     Private Sub Form1_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Dim serviceName As String = "wIP2Ban"
-        Dim sc As New ServiceController(serviceName)
         Dim serviceExists As Boolean = ServiceController.GetServices().Any(Function(s) s.ServiceName = serviceName)
         If Not serviceExists Then
             Dim result As DialogResult = MessageBox.Show("Der Windowsdienst wIP2Ban existiert nicht. Soll er erstellt werden?", "Beenden", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
@@ -168,7 +167,6 @@ Public Class Form1
                 If rule.Name.StartsWith("IP2Ban_") Then
                     ' Zeitstempel aus dem Regelnamen extrahieren
                     Dim timestamp As Long = rule.Name.Split("_"c)(2)
-                    Dim timestamp_now As Long = Now.Ticks
 
                     Try
                         RemoveFirewallRule(rule.Name)
